@@ -75,17 +75,17 @@ Public Class DemoApplicationForm
             StatusTextBox.Invoke(New OnConnectionStatusChangedDelegate(AddressOf Penetrometer_OnConnectionStatusChanged), sender, e)
         Else
 
-            If (e.ConnectionStatus = ConnectionStatusEventArgs.enuConnectionStatus.OPEN) Then
+            If (e.ConnectionStatus = ConnectionStatusEventArgs.enuConnectionStatus.Connected) Then
                 StatusTextBox.Text = "Connected"
-                ActuatorSpeedTextBox.Text = _penetrometer.ActuatorSpeed
+                ActuatorSpeedTextBox.Text = _penetrometer.DownSpeed
                 CalibrationDateTextBox.Text = _penetrometer.CalibrationDate
                 CalibrationMultiplierTextBox.Text = _penetrometer.CalibrationMultiplier
                 TriggerThresholdTextBox.Text = _penetrometer.TriggerThreshold
-            ElseIf (e.ConnectionStatus = ConnectionStatusEventArgs.enuConnectionStatus.REOPENING) Then
+            ElseIf (e.ConnectionStatus = ConnectionStatusEventArgs.enuConnectionStatus.Connecting) Then
                 StatusTextBox.Text = "Connecting"
             Else
                 StatusTextBox.Text = "Disconnected"
-                ' Any status other than OPEN or REOPENING is treated as a lost connection, so the
+                ' Any status other than Connected or Connecting is treated as a lost connection, so the
                 ' port is closed and the button text is reset.
                 ClosePenetrometer()
             End If
@@ -117,7 +117,7 @@ Public Class DemoApplicationForm
             TestTypeTextBox.Invoke(New OnTestCompletedDelegate(AddressOf Penetrometer_OnTestCompleted), sender, e)
 
         Else
-            If (e.TestType = TestCompletedEventArgs.enuTestType.MAX_PRESSURE) Then
+            If (e.TestType = TestCompletedEventArgs.enuTestType.MaxPressure) Then
                 TestTypeTextBox.Text = "Max Pressure"
             Else
                 TestTypeTextBox.Text = "Yield Pressure"

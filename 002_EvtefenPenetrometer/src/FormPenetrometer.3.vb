@@ -14,9 +14,41 @@ Partial Public Class FormPenetrometer
     ''' Nothing once an open device has been closed.
     ''' </summary>
     Private Sub FormPenetrometer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ClosePenetrometer()
+        Try
+            Me.Cursor = Cursors.WaitCursor
+
+            ClosePenetrometer()
+
+            ConfigManager.Instance.AutoReconnectToPenetrometer = Me.chkComportAutoConnect.Checked
+            ConfigManager.Instance.Comport = cboComPort.Value
+            ConfigManager.Instance.UseDynamicOffsetCalibration = Me.cbxUseDynamicOffsetCalculation.Checked
+            ConfigManager.Instance.YieldPoint = Double.Parse(Me.txtYieldPoint.Text)
+            ConfigManager.Instance.Save()
+            ' Asks the processor loop to stop, waits briefly on the reset event, then aborts the
+            ' thread if it is still running.
+            _stopThreads = True
+            If Not _msgProcessorThreadResetEvent.SafeWaitHandle.IsClosed Then
+                _msgProcessorThreadResetEvent.WaitOne(1000, False)
+
+                _msgProcessorThreadResetEvent.Close()
+                _msgProcessorThreadResetEvent = Nothing
+            End If
+            If _msgProcessorThread.ThreadState = System.Threading.ThreadState.Running Then
+                _msgProcessorThread.Abort()
+            End If
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
         RaiseEvent OnPenetrometerClosed()
     End Sub
+
+    ''' <summary>
+    ''' Closing validates only the enabled fields, so the device fields, disabled and empty while
+    ''' no device is connected, do not keep the window open.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return ValidateChildren(ValidationConstraints.Enabled)
+    End Function
 
     Public Sub OnTimer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
         _penetrometer.PerformTest()
@@ -135,7 +167,7 @@ Partial Public Class FormPenetrometer
 
 #Region " Penetrometer Events "
 
-    Private WithEvents _penetrometer As IPenetrometer
+    Private WithEvents _penetrometer As Penetrometer
     Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         _penetrometer.MoveUp()
     End Sub
@@ -559,34 +591,8 @@ Partial Public Class FormPenetrometer
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Try
-            Me.Cursor = Cursors.WaitCursor
-
-            ClosePenetrometer()
-
-            ConfigManager.Instance.AutoReconnectToPenetrometer = Me.chkComportAutoConnect.Checked
-            ConfigManager.Instance.Comport = cboComPort.Value
-            ConfigManager.Instance.UseDynamicOffsetCalibration = Me.cbxUseDynamicOffsetCalculation.Checked
-            ConfigManager.Instance.YieldPoint = Double.Parse(Me.txtYieldPoint.Text)
-            ConfigManager.Instance.Save()
-            ' Asks the processor loop to stop, waits briefly on the reset event, then aborts the
-            ' thread if it is still running.
-            _stopThreads = True
-            If Not _msgProcessorThreadResetEvent.SafeWaitHandle.IsClosed Then
-                _msgProcessorThreadResetEvent.WaitOne(1000, False)
-
-                _msgProcessorThreadResetEvent.Close()
-                _msgProcessorThreadResetEvent = Nothing
-            End If
-            If _msgProcessorThread.ThreadState = System.Threading.ThreadState.Running Then
-                _msgProcessorThread.Abort()
-            End If
-            Me.DialogResult = DialogResult.OK
-            Me.Close()
-
-        Finally
-            Me.Cursor = Cursors.Default
-        End Try
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
     End Sub
 
     Private Sub ClosePenetrometer()

@@ -216,8 +216,6 @@ Partial Public Class FormPenetrometer
         ' calculation parses this rounded text rather than rawArgs.RawData.
         txtRawData.Text = Double.Parse(Format(rawArgs.RawData, "0.000")).ToString
 
-        Dim displayValue As Double
-
         Select Case _checkCalibrationState
 
             Case enuCheckCalibration.CalibrateOffset
@@ -229,18 +227,7 @@ Partial Public Class FormPenetrometer
                 _penReadingAverageIndex = 0
 
             Case enuCheckCalibration.MeasureTestWeight
-                If InvertLoadCellCheckBox.Checked = True Then
-                    ' With the load cell inverted, a hanging weight lowers the raw value, so
-                    ' the load is the zero minus the raw value. Example: (5000 - 4500) * 0.004
-                    ' = 2.0 kg.
-                    displayValue = (_checkCalibrationOffset - Double.Parse(txtRawData.Text)) * Double.Parse(txtCalibrationMultiplier.Text)
-                Else
-                    displayValue = (Double.Parse(txtRawData.Text) - _checkCalibrationOffset) * Double.Parse(txtCalibrationMultiplier.Text)
-                End If
-
-                ' The reading is shown in whole grams, so 2.0 kg displays as 2000. This lets
-                ' it be compared with the test weight to within 10 g.
-                lblPenReading.Text = Format$(displayValue * 1000, "0")
+                UpdateLoadCellInvert()
 
                 _penReadingAverageIndex += 1
 
@@ -287,6 +274,29 @@ Partial Public Class FormPenetrometer
 
     End Sub
 
+
+    ''' <summary>
+    ''' Shows the calibration check's reading in grams from the latest raw value, in the direction
+    ''' the Invert Load Cell box gives. It changes nothing unless a check is measuring.
+    ''' </summary>
+    Private Sub UpdateLoadCellInvert() Handles InvertLoadCellCheckBox.CheckedChanged
+        If _checkCalibrationState <> enuCheckCalibration.MeasureTestWeight Then Return
+
+        Dim displayValue As Double
+
+        If InvertLoadCellCheckBox.Checked = True Then
+            ' With the load cell inverted, a hanging weight lowers the raw value, so
+            ' the load is the zero minus the raw value. Example: (5000 - 4500) * 0.004
+            ' = 2.0 kg.
+            displayValue = (_checkCalibrationOffset - Double.Parse(txtRawData.Text)) * Double.Parse(txtCalibrationMultiplier.Text)
+        Else
+            displayValue = (Double.Parse(txtRawData.Text) - _checkCalibrationOffset) * Double.Parse(txtCalibrationMultiplier.Text)
+        End If
+
+        ' The reading is shown in whole grams, so 2.0 kg displays as 2000. This lets
+        ' it be compared with the test weight to within 10 g.
+        lblPenReading.Text = Format$(displayValue * 1000, "0")
+    End Sub
 
 #End Region
 

@@ -33,6 +33,14 @@ Partial Public Class FormPenetrometer
     Private _penReadingAverageIndex As Integer
 
     Public Event OnPenetrometerClosed As OnPenetrometerClosedEventHandler
+    Public Delegate Sub OnPenetrometerClosedEventHandler()
+
+    ' The steps of the calibration check: waiting, taking the zero, measuring the test weight.
+    Private Enum enuCheckCalibration
+        Idle
+        CalibrateOffset
+        MeasureTestWeight
+    End Enum
     ''' <summary>
     ''' A System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject
     ''' is set, so Elapsed code that touches controls must marshal back to the UI thread.
