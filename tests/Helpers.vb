@@ -64,8 +64,14 @@ Public Class DeviceRig
     End Function
     Private _printed As String = ""
 
+    ''' <summary>Stops the device; its port stays, silent.</summary>
+    Public Sub StopDevice()
+        _processes(1).Kill()
+        _processes(1).WaitForExit()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each process As Process In _processes
+        For Each process As Process In _processes.Where(Function(p) Not p.HasExited).Reverse()
             process.Kill()
             process.WaitForExit()
         Next

@@ -842,6 +842,7 @@ Public Class Penetrometer
 
         _receiveThreadResetEvent = New ManualResetEvent(True)
 
+        _stopThreads = False
         _rxThread = New Thread(AddressOf rxThread)
         _rxThread.SetApartmentState(ApartmentState.MTA)
         _rxThread.IsBackground = True
