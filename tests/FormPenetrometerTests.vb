@@ -27,8 +27,7 @@ Public Class FormPenetrometerTests
                     Assert.Equal("Connected", ControlOf(form, "txtConnectionStatus").Text)
                 End Using
             Finally
-                config.AutoReconnectToPenetrometer = False
-                config.Unit = "kg"
+                ResetSettings()
             End Try
         End Using
     End Sub

@@ -22,9 +22,30 @@ Public Module Helpers
         Return type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
     End Function
 
+    ''' <summary>Puts the shared settings back to their defaults.</summary>
+    Public Sub ResetSettings()
+        Dim config As ConfigManager = ConfigManager.Instance
+        config.Comport = ""
+        config.YieldPoint = 0.6
+        config.UseDynamicOffsetCalibration = True
+        config.AutoReconnectToPenetrometer = False
+        config.OutputFormat = "Down"
+        config.GroupSize = 2
+        config.Unit = "kg"
+    End Sub
+
     Public Function ControlOf(form As Control, name As String) As Control
         Return form.Controls.Find(name, True).Single()
     End Function
+
+    Public Sub Click(form As Control, name As String)
+        CType(ControlOf(form, name), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Presses the named button with the mouse (down), or releases it (up).</summary>
+    Public Sub Mouse(form As Control, name As String, down As Boolean)
+        CallPrivate(ControlOf(form, name), If(down, "OnMouseDown", "OnMouseUp"), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+    End Sub
 
     Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
@@ -49,20 +70,22 @@ Public Class DeviceRig
         Assert.True(WaitFor(Function() File.Exists(port & ".device"), 5))
         Dim device As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Device.exe")
         _processes.Add(Process.Start(New ProcessStartInfo("mono", $"""{device}"" {port}.device {String.Join(" ", options)}") With {.UseShellExecute = False, .RedirectStandardOutput = True}))
+        AddHandler _processes(1).OutputDataReceived, Sub(sender, e)
+                                                        SyncLock _printed
+                                                            _printed.Append(e.Data & vbLf)
+                                                        End SyncLock
+                                                    End Sub
+        _processes(1).BeginOutputReadLine()
         Threading.Thread.Sleep(700)
     End Sub
 
     ''' <summary>What the device has printed so far.</summary>
     Public Function Output() As String
-        Dim device As Process = _processes(1)
-        Dim text As New Text.StringBuilder
-        While device.StandardOutput.Peek() >= 0
-            text.Append(ChrW(device.StandardOutput.Read()))
-        End While
-        _printed &= text.ToString()
-        Return _printed
+        SyncLock _printed
+            Return _printed.ToString()
+        End SyncLock
     End Function
-    Private _printed As String = ""
+    Private ReadOnly _printed As New Text.StringBuilder
 
     ''' <summary>Stops the device; its port stays, silent.</summary>
     Public Sub StopDevice()
@@ -103,7 +126,7 @@ Public Class MessageBoxes
                 OnDialog(dialog)
             Else
                 Texts.Add(CStr(text.GetValue(dialog)))
-                dialog.Close()
+                dialog.Invoke(New MethodInvoker(AddressOf dialog.Close))
             End If
         Next
         _timer.Start()

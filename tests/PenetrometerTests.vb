@@ -73,13 +73,17 @@ Public Class PenetrometerTests
     End Sub
 
     <Fact>
-    Public Sub APortThatCannotOpenRaisesAnInvalidComportError()
-        Using penetrometer As New Penetrometer
+    Public Sub APortThatCannotOpenRaisesAnInvalidComportErrorAndTheNextPortOpens()
+        Using device As New DeviceRig("COM24"), penetrometer As New Penetrometer
             Dim events As New Recorder(penetrometer)
             penetrometer.Open("COM_MISSING")
             Assert.False(penetrometer.IsOpen())
             Assert.Equal(ErrorEventArgs.PenetrometerErrors.InvalidComport, events.Errors.Single().Errors)
             Assert.StartsWith("Error opening comport: ", events.Errors.Single().ErrorMessage)
+
+            SerialEventRaiser.Start(penetrometer)
+            penetrometer.Open(device.Port)
+            Assert.True(WaitFor(Function() events.Connections() = 1))
         End Using
     End Sub
 

@@ -362,8 +362,10 @@ Public Class Penetrometer
 
 
         Catch e As Exception
-            ' Open failures are reported through OnError rather than thrown.
+            ' Open failures are reported through OnError rather than thrown, and the connection is
+            ' closed so that the next Open starts afresh on the port it is given.
             FireErrorEvent(New ErrorEventArgs(ErrorEventArgs.PenetrometerErrors.InvalidComport, "Error opening comport: " + e.Message))
+            Close()
         End Try
     End Sub
 

@@ -7,6 +7,7 @@
 ' the test weight's counts. "go" streams "1,<raw>" lines of a load that rises to the firmness
 ' (kg) over 60% of the measuring depth, then falls to 60% of it. A file named "weight" in its
 ' working folder, holding grams, hangs that test weight on the load cell; deleting it removes it.
+' A file named "error" there is sent as an "E,<its text>" error line, then deleted.
 
 Module Device
 
@@ -81,6 +82,10 @@ Module Device
                 Dim grams As Double = 0
                 If File.Exists("weight") Then Double.TryParse(File.ReadAllText("weight"), NumberStyles.Float, CultureInfo.InvariantCulture, grams)
                 Send("0," & Raw(-grams / 1000))
+                If File.Exists("error") Then
+                    Send("E," & File.ReadAllText("error").Trim())
+                    File.Delete("error")
+                End If
             End If
             Thread.Sleep(100)
         Loop
