@@ -39,7 +39,7 @@ Public Module Helpers
     End Function
 
     Public Sub Click(form As Control, name As String)
-        CType(ControlOf(form, name), Button).PerformClick()
+        CallPrivate(ControlOf(form, name), "OnClick", EventArgs.Empty)
     End Sub
 
     ''' <summary>Presses the named button with the mouse (down), or releases it (up).</summary>
@@ -48,7 +48,11 @@ Public Module Helpers
     End Sub
 
     Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
+        Dim type As Type = target.GetType()
+        While type.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic) Is Nothing
+            type = type.BaseType
+        End While
+        Return type.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
     End Function
 
 End Module
@@ -99,6 +103,7 @@ Public Class DeviceRig
             process.WaitForExit()
         Next
         File.Delete(Port)
+        File.Delete(Port & ".device")
     End Sub
 End Class
 

@@ -140,9 +140,34 @@ Partial Public Class FormPenetrometer
         End If
     End Sub
 
+    ''' <summary>
+    ''' Starts a test every three seconds until pressed again.
+    ''' </summary>
+    Private Sub LoopButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LoopButton.Click
+        If IsNothing(_penetrometer) Then
+            MessageBox.Show("Please connect to the penetromter before performing this operation", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            loopTimer.Enabled = Not loopTimer.Enabled
+        End If
+    End Sub
+
 #End Region
 
 #Region "Check Calibration"
+
+    ''' <summary>
+    ''' Opens the multiplier and calibration date entry for the connected penetrometer.
+    ''' </summary>
+    Private Sub SetupButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SetupButton.Click
+        If IsNothing(_penetrometer) Then
+            MessageBox.Show("Please connect to the penetromter before performing this operation", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            Dim frmConfirm As New EnterMultiplier
+            frmConfirm.setPenetrometer(_penetrometer)
+            frmConfirm.Center_Form()
+            frmConfirm.ShowDialog()
+        End If
+    End Sub
 
     Private Sub ZeroButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ZeroButton.Click
         ' ZERO becomes visible once Check Calibration is pressed. Its first press switches to

@@ -145,6 +145,13 @@ Namespace Infragistics.Win.Misc
 
         Public Property UseOsThemes As DefaultableBoolean
 
+        ' Paints its own face and text, which a plain button of this height leaves out.
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            e.Graphics.Clear(BackColor)
+            ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, If(Capture, Border3DStyle.Sunken, Border3DStyle.Raised))
+            TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+        End Sub
+
         Public Property Appearance As Appearance
             Get
                 Return _appearance
@@ -198,6 +205,7 @@ Namespace Infragistics.Win.UltraWinEditors
         Implements ISupportInitialize
 
         Private ReadOnly _items As ValueListItemsCollection
+        Private _value As String = ""
 
         Public Event ValueChanged As EventHandler
 
@@ -234,6 +242,17 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)
+            OnValueChanged(e)
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            OnValueChanged(e)
+        End Sub
+
+        Private Sub OnValueChanged(e As EventArgs)
+            If Text = _value Then Return
+            _value = Text
             RaiseEvent ValueChanged(Me, e)
         End Sub
 
