@@ -105,7 +105,7 @@ Public Class DemoApplicationTests
 
     <Fact>
     Public Sub ShowConfigurationOpensTheConfigurationWindowAgainAfterItWasClosed()
-        Using form As New Demo
+        Using boxes As New MessageBoxes, form As New Demo
             form.Show()
             Click(form, "ShowConfigButton")
             Dim first As FormPenetrometer = CType(GetField(form, "_penConfig"), FormPenetrometer)
@@ -117,6 +117,7 @@ Public Class DemoApplicationTests
             Dim second As FormPenetrometer = CType(GetField(form, "_penConfig"), FormPenetrometer)
             Assert.True(WaitFor(Function() second.Visible))
             second.Dispose()
+            Assert.Empty(boxes.Texts)
         End Using
     End Sub
 
