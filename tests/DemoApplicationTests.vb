@@ -1,5 +1,4 @@
 Imports DemoApplication
-Imports SerialEvents
 
 Public Class DemoApplicationTests
 
@@ -97,9 +96,9 @@ Public Class DemoApplicationTests
             Assert.True(WaitFor(Function() device.Output().EndsWith("Actuator moving up at 20 mm/s" & vbLf)))
             Mouse(form, "UpButton", False)
             Mouse(form, "DownButton", True)
-            Assert.True(WaitFor(Function() device.Output().EndsWith("Actuator stopped" & vbLf & "Received: xd" & vbLf & "Actuator moving down at 15 mm/s" & vbLf)))
+            Assert.True(WaitFor(Function() device.Output().EndsWith(" mm" & vbLf & "Received: xd" & vbLf & "Actuator moving down at 15 mm/s" & vbLf)))
             Mouse(form, "DownButton", False)
-            Assert.True(WaitFor(Function() device.Output().EndsWith("Received: xo" & vbLf & "Actuator stopped" & vbLf)))
+            Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(device.Output(), "Received: xo\nActuator stopped at [0-9.]+ mm\n$")))
         End Using
     End Sub
 

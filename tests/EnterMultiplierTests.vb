@@ -1,5 +1,3 @@
-Imports SerialEvents
-
 Public Class EnterMultiplierTests
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports SerialEvents
-
 Public Class FormPenetrometerTests
 
     ''' <summary>The configuration window, whose penetrometer is closed when the test ends.</summary>
@@ -246,7 +244,7 @@ Public Class FormPenetrometerTests
             Mouse(form, "btnUp", True)
             Assert.True(WaitFor(Function() device.Output().EndsWith("Actuator moving up at 20 mm/s" & vbLf)))
             Mouse(form, "btnUp", False)
-            Assert.True(WaitFor(Function() device.Output().EndsWith("Actuator stopped" & vbLf)))
+            Assert.True(WaitFor(Function() device.Output().EndsWith(" mm" & vbLf)))
             Assert.Contains("Received: xd" & vbLf & "Actuator moving down at 15 mm/s" & vbLf & "Received: xo", device.Output())
         End Using
     End Sub

@@ -1,5 +1,4 @@
 Imports System.Collections.Concurrent
-Imports SerialEvents
 Imports ErrorEventArgs = Evtefen.Penetrometer.ErrorEventArgs
 Imports Status = Evtefen.Penetrometer.ConnectionStatusEventArgs.enuConnectionStatus
 

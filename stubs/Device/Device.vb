@@ -22,6 +22,11 @@ Module Device
     Private _output As Stream
     Private _testing As Boolean
     Private _kgPerCount As Double
+    ' The actuator: its position below the top (mm), and its speed since it last changed (mm/s,
+    ' down positive).
+    Private _position As Double
+    Private _speed As Double
+    Private _moved As Date
 
     Sub Main(args As String())
         For i As Integer = 1 To args.Length - 2 Step 2
@@ -62,11 +67,14 @@ Module Device
                 Dim test As New Thread(AddressOf SendTest) With {.IsBackground = True}
                 test.Start()
             Case "xd"
+                Move(Number("ad"))
                 Console.WriteLine("Actuator moving down at " & Settings("ad") & " mm/s")
             Case "xu"
+                Move(-Number("au"))
                 Console.WriteLine("Actuator moving up at " & Settings("au") & " mm/s")
             Case "xo"
-                Console.WriteLine("Actuator stopped")
+                Move(0)
+                Console.WriteLine("Actuator stopped at " & _position.ToString("0.0", CultureInfo.InvariantCulture) & " mm")
             Case "CW"
                 Console.WriteLine("Calibration mode")
             Case "CX"
@@ -74,6 +82,12 @@ Module Device
             Case Else
                 Send("E,Unknown command " & line)
         End Select
+    End Sub
+
+    Private Sub Move(speed As Double)
+        _position = Math.Max(0, _position + _speed * (Now - _moved).TotalSeconds)
+        _speed = speed
+        _moved = Now
     End Sub
 
     Private Sub SendIdleReadings()
