@@ -1,17 +1,13 @@
 Public Class ConfigManagerTests
 
-    Private Shared Function NewRun() As ConfigManager
-        Return CType(Activator.CreateInstance(GetType(ConfigManager), True), ConfigManager)
-    End Function
-
     Private Shared Function Values(config As ConfigManager) As Object()
         Return {config.Comport, config.YieldPoint, config.UseDynamicOffsetCalibration, config.AutoReconnectToPenetrometer, config.OutputFormat, config.GroupSize, config.Unit}
     End Function
 
     <Fact>
-    Public Sub DefaultsOnFirstUseAndSavedValuesReadBackInANewRun()
-        File.Delete(CStr(GetField(NewRun(), "ConfigPath")))
-        Dim config As ConfigManager = NewRun()
+    Public Sub DefaultsOnFirstUseAndSavedValuesReadBackInASettingsInANewRun()
+        File.Delete(CStr(GetField(SettingsInANewRun(), "ConfigPath")))
+        Dim config As ConfigManager = SettingsInANewRun()
         Assert.Equal({"", 0.6, True, False, "Down", 2, "kg"}, Values(config))
 
         config.Comport = "COM5"
@@ -23,15 +19,15 @@ Public Class ConfigManagerTests
         config.Unit = "lbs"
         config.Save()
 
-        Assert.Equal({"COM5", 1.5, False, True, "ZigZag", 4, "lbs"}, Values(NewRun()))
+        Assert.Equal({"COM5", 1.5, False, True, "ZigZag", 4, "lbs"}, Values(SettingsInANewRun()))
         File.Delete(CStr(GetField(config, "ConfigPath")))
     End Sub
 
     <Fact>
     Public Sub ADamagedSettingsFileGivesTheDefaults()
-        Dim path As String = CStr(GetField(NewRun(), "ConfigPath"))
+        Dim path As String = CStr(GetField(SettingsInANewRun(), "ConfigPath"))
         File.WriteAllText(path, "<DocumentElement><ConfigTable><Comport>COM9</Comport>")
-        Assert.Equal({"", 0.6, True, False, "Down", 2, "kg"}, Values(NewRun()))
+        Assert.Equal({"", 0.6, True, False, "Down", 2, "kg"}, Values(SettingsInANewRun()))
         File.Delete(path)
     End Sub
 

@@ -12,10 +12,6 @@ Public Class DemoApplicationTests
         End Sub
     End Class
 
-    Private Shared Function Values(form As Control, ParamArray names As String()) As String()
-        Return names.Select(Function(name) ControlOf(form, name).Text).ToArray()
-    End Function
-
     Private Shared Sub Connect(form As DemoApplicationForm, port As String)
         form.Show()
         SerialEventRaiser.Start(form)
@@ -67,11 +63,7 @@ Public Class DemoApplicationTests
             Connect(form, device.Port)
             Assert.True(WaitFor(Function() ControlOf(form, "RawDataTextBox").Text = "5000"))
             File.WriteAllText("weight", "2000")
-            Try
-                Assert.True(WaitFor(Function() ControlOf(form, "RawDataTextBox").Text = "4500"))
-            Finally
-                File.Delete("weight")
-            End Try
+            Assert.True(WaitFor(Function() ControlOf(form, "RawDataTextBox").Text = "4500"))
         End Using
     End Sub
 

@@ -19,10 +19,6 @@ Public Class FormPenetrometerTests
         Assert.Equal("Connected", ControlOf(form, "txtConnectionStatus").Text)
     End Sub
 
-    Private Shared Function Values(form As Control, ParamArray names As String()) As String()
-        Return names.Select(Function(name) ControlOf(form, name).Text).ToArray()
-    End Function
-
     Private Shared Function Formats(form As Control) As String
         Return String.Join(",", CType(ControlOf(form, "comboOutputFormat"), ComboBox).Items.Cast(Of Object))
     End Function
@@ -290,16 +286,12 @@ Public Class FormPenetrometerTests
     Public Sub CheckCalibrationShowsTheTestWeightInGrams()
         Using device As New DeviceRig("COM1"), boxes As New MessageBoxes, form As New Window
             Connect(form, device.Port, boxes)
-            Try
-                CheckCalibration(form, 2000)
-                Assert.True(ControlOf(form, "btnRecalibrate").Visible)
-                Click(form, "btnCheckCalibration")
-                Assert.Equal({"Check Calibration", ""}, Values(form, "btnCheckCalibration", "lblCalibrationText"))
-                Assert.False(ControlOf(form, "lblPenReading").Visible)
-                Assert.True(WaitFor(Function() device.Output().Split({"Received: CX"}, StringSplitOptions.None).Length = 3))
-            Finally
-                File.Delete("weight")
-            End Try
+            CheckCalibration(form, 2000)
+            Assert.True(ControlOf(form, "btnRecalibrate").Visible)
+            Click(form, "btnCheckCalibration")
+            Assert.Equal({"Check Calibration", ""}, Values(form, "btnCheckCalibration", "lblCalibrationText"))
+            Assert.False(ControlOf(form, "lblPenReading").Visible)
+            Assert.True(WaitFor(Function() device.Output().Split({"Received: CX"}, StringSplitOptions.None).Length = 3))
         End Using
     End Sub
 
@@ -307,18 +299,14 @@ Public Class FormPenetrometerTests
     Public Sub RecalibrateSendsTheMultiplierForTheHungWeight()
         Using device As New DeviceRig("COM2"), boxes As New MessageBoxes, form As New Window
             Connect(form, device.Port, boxes)
-            Try
-                CheckCalibration(form, 2000)
-                Click(form, "btnRecalibrate")
-                Assert.Equal("Enter calibration weight. The weight must be over 1500g.", ControlOf(form, "lblCalibrationText").Text)
-                ControlOf(form, "txtCalibrationValue").Text = "2400"
-                Click(form, "btnRecalibrate")
-                Assert.True(WaitFor(Function() ControlOf(form, "txtCalibrationMultiplier").Text = "0.00480000"))
-                Assert.Contains("Received: M,0.00480000", device.Output())
-                Assert.Equal("Recalibrate", ControlOf(form, "btnRecalibrate").Text)
-            Finally
-                File.Delete("weight")
-            End Try
+            CheckCalibration(form, 2000)
+            Click(form, "btnRecalibrate")
+            Assert.Equal("Enter calibration weight. The weight must be over 1500g.", ControlOf(form, "lblCalibrationText").Text)
+            ControlOf(form, "txtCalibrationValue").Text = "2400"
+            Click(form, "btnRecalibrate")
+            Assert.True(WaitFor(Function() ControlOf(form, "txtCalibrationMultiplier").Text = "0.00480000"))
+            Assert.Contains("Received: M,0.00480000", device.Output())
+            Assert.Equal("Recalibrate", ControlOf(form, "btnRecalibrate").Text)
         End Using
     End Sub
 
@@ -413,7 +401,7 @@ Public Class FormPenetrometerTests
                 Assert.True(ControlOf(form, "NumericGroupSize").Visible)
                 CType(ControlOf(form, "NumericGroupSize"), NumericUpDown).Value = 4
                 CType(ControlOf(form, "lbsRadioButton"), RadioButton).Checked = True
-                Dim saved As ConfigManager = CType(Activator.CreateInstance(GetType(ConfigManager), True), ConfigManager)
+                Dim saved As ConfigManager = SettingsInANewRun()
                 Assert.Equal({"ZigZag", "4", "lbs"}, {saved.OutputFormat, saved.GroupSize.ToString(), saved.Unit})
             Finally
                 ResetSettings()
@@ -451,7 +439,7 @@ Public Class FormPenetrometerTests
                 Assert.True(form.IsDisposed)
                 Assert.False(penetrometer.IsOpen())
                 Assert.True(WaitFor(Function() Not CType(GetField(form, "_msgProcessorThread"), Threading.Thread).IsAlive))
-                Dim saved As ConfigManager = CType(Activator.CreateInstance(GetType(ConfigManager), True), ConfigManager)
+                Dim saved As ConfigManager = SettingsInANewRun()
                 Assert.Equal({"1.2", "COM4"}, {saved.YieldPoint.ToString(), saved.Comport})
             Finally
                 ResetSettings()
@@ -507,17 +495,13 @@ Public Class FormPenetrometerTests
         Using device As New DeviceRig("COM10"), boxes As New MessageBoxes, form As New Window
             form.setPassword(1419)
             Connect(form, device.Port, boxes)
-            Try
-                Dim reading As Label = CheckCalibration(form, 2000)
-                Dim invert As CheckBox = CType(ControlOf(form, "InvertLoadCellCheckBox"), CheckBox)
-                Assert.True(invert.Visible)
-                invert.Checked = False
-                Assert.Equal("-2000", reading.Text)
-                invert.Checked = True
-                Assert.Equal("2000", reading.Text)
-            Finally
-                File.Delete("weight")
-            End Try
+            Dim reading As Label = CheckCalibration(form, 2000)
+            Dim invert As CheckBox = CType(ControlOf(form, "InvertLoadCellCheckBox"), CheckBox)
+            Assert.True(invert.Visible)
+            invert.Checked = False
+            Assert.Equal("-2000", reading.Text)
+            invert.Checked = True
+            Assert.Equal("2000", reading.Text)
         End Using
     End Sub
 

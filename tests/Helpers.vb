@@ -22,6 +22,15 @@ Public Module Helpers
         Return type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
     End Function
 
+    ''' <summary>The settings as a new run of the program reads them from the settings file.</summary>
+    Public Function SettingsInANewRun() As ConfigManager
+        Return CType(Activator.CreateInstance(GetType(ConfigManager), True), ConfigManager)
+    End Function
+
+    Public Function Values(form As Control, ParamArray names As String()) As String()
+        Return names.Select(Function(name) ControlOf(form, name).Text).ToArray()
+    End Function
+
     ''' <summary>Puts the shared settings back to their defaults.</summary>
     Public Sub ResetSettings()
         Dim config As ConfigManager = ConfigManager.Instance
@@ -59,7 +68,7 @@ End Module
 
 ''' <summary>
 ''' The device stand-in on one end of a socat pair whose other end is the link Port in the
-''' working folder.
+''' working folder; a test weight hung through the folder's "weight" file goes with it.
 ''' </summary>
 Public Class DeviceRig
     Implements IDisposable
@@ -104,6 +113,7 @@ Public Class DeviceRig
         Next
         File.Delete(Port)
         File.Delete(Port & ".device")
+        File.Delete("weight")
     End Sub
 End Class
 
