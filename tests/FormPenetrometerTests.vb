@@ -426,21 +426,26 @@ Public Class FormPenetrometerTests
     End Sub
 
     <Fact>
-    Public Sub CloseSavesTheSettingsStopsTheCommandThreadAndClosesTheDevice()
-        Using device As New DeviceRig("COM4"), boxes As New MessageBoxes, form As New Window
-            Connect(form, device.Port, boxes)
-            Dim penetrometer As Penetrometer = CType(GetField(form, "__penetrometer"), Penetrometer)
-            Dim closed As Boolean
-            AddHandler form.OnPenetrometerClosed, Sub() closed = True
-            ControlOf(form, "txtYieldPoint").Text = "1.2"
+    Public Sub AnyCloseClosesTheDeviceAndOnlySaveAndCloseSavesAndStopsTheCommandThread()
+        Using device As New DeviceRig("COM4")
             Try
-                Click(form, "btnCancel")
-                Assert.True(closed)
-                Assert.True(form.IsDisposed)
-                Assert.False(penetrometer.IsOpen())
-                Assert.True(WaitFor(Function() Not CType(GetField(form, "_msgProcessorThread"), Threading.Thread).IsAlive))
-                Dim saved As ConfigManager = SettingsInANewRun()
-                Assert.Equal({"1.2", "COM4"}, {saved.YieldPoint.ToString(), saved.Comport})
+                For Each saveAndClose As Boolean In {False, True}
+                    Using boxes As New MessageBoxes, form As New Window
+                        Connect(form, device.Port, boxes)
+                        Dim penetrometer As Penetrometer = CType(GetField(form, "__penetrometer"), Penetrometer)
+                        Dim closed As Boolean
+                        AddHandler form.OnPenetrometerClosed, Sub() closed = True
+                        ControlOf(form, "txtYieldPoint").Text = "1.2"
+                        Dim before As ConfigManager = SettingsInANewRun()
+                        If saveAndClose Then Click(form, "btnCancel") Else form.Close()
+                        Assert.True(closed)
+                        Assert.True(form.IsDisposed)
+                        Assert.False(penetrometer.IsOpen())
+                        Assert.Equal(saveAndClose, WaitFor(Function() Not CType(GetField(form, "_msgProcessorThread"), Threading.Thread).IsAlive, 2))
+                        Dim saved As ConfigManager = SettingsInANewRun()
+                        Assert.Equal(If(saveAndClose, {"1.2", "COM4"}, {before.YieldPoint.ToString(), before.Comport}), {saved.YieldPoint.ToString(), saved.Comport})
+                    End Using
+                Next
             Finally
                 ResetSettings()
                 ConfigManager.Instance.Save()

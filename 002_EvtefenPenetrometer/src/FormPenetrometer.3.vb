@@ -14,31 +14,7 @@ Partial Public Class FormPenetrometer
     ''' Nothing once an open device has been closed.
     ''' </summary>
     Private Sub FormPenetrometer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Try
-            Me.Cursor = Cursors.WaitCursor
-
-            ClosePenetrometer()
-
-            ConfigManager.Instance.AutoReconnectToPenetrometer = Me.chkComportAutoConnect.Checked
-            ConfigManager.Instance.Comport = cboComPort.Value
-            ConfigManager.Instance.UseDynamicOffsetCalibration = Me.cbxUseDynamicOffsetCalculation.Checked
-            ConfigManager.Instance.YieldPoint = Double.Parse(Me.txtYieldPoint.Text)
-            ConfigManager.Instance.Save()
-            ' Asks the processor loop to stop, waits briefly on the reset event, then aborts the
-            ' thread if it is still running.
-            _stopThreads = True
-            If Not _msgProcessorThreadResetEvent.SafeWaitHandle.IsClosed Then
-                _msgProcessorThreadResetEvent.WaitOne(1000, False)
-
-                _msgProcessorThreadResetEvent.Close()
-                _msgProcessorThreadResetEvent = Nothing
-            End If
-            If _msgProcessorThread.ThreadState = System.Threading.ThreadState.Running Then
-                _msgProcessorThread.Abort()
-            End If
-        Finally
-            Me.Cursor = Cursors.Default
-        End Try
+        ClosePenetrometer()
         RaiseEvent OnPenetrometerClosed()
     End Sub
 
@@ -591,8 +567,34 @@ Partial Public Class FormPenetrometer
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = DialogResult.OK
-        Me.Close()
+        Try
+            Me.Cursor = Cursors.WaitCursor
+
+            ClosePenetrometer()
+
+            ConfigManager.Instance.AutoReconnectToPenetrometer = Me.chkComportAutoConnect.Checked
+            ConfigManager.Instance.Comport = cboComPort.Value
+            ConfigManager.Instance.UseDynamicOffsetCalibration = Me.cbxUseDynamicOffsetCalculation.Checked
+            ConfigManager.Instance.YieldPoint = Double.Parse(Me.txtYieldPoint.Text)
+            ConfigManager.Instance.Save()
+            ' Asks the processor loop to stop, waits briefly on the reset event, then aborts the
+            ' thread if it is still running.
+            _stopThreads = True
+            If Not _msgProcessorThreadResetEvent.SafeWaitHandle.IsClosed Then
+                _msgProcessorThreadResetEvent.WaitOne(1000, False)
+
+                _msgProcessorThreadResetEvent.Close()
+                _msgProcessorThreadResetEvent = Nothing
+            End If
+            If _msgProcessorThread.ThreadState = System.Threading.ThreadState.Running Then
+                _msgProcessorThread.Abort()
+            End If
+            Me.DialogResult = DialogResult.OK
+            Me.Close()
+
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub ClosePenetrometer()
