@@ -132,12 +132,6 @@ Namespace Infragistics.Win.Misc
                 value.Attach(Me)
             End Set
         End Property
-
-        ' Paints its own text, which a plain label leaves out when a line is taller than the label.
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Dim flags As TextFormatFlags = TextFormatFlags.WordBreak Or TextFormatFlags.NoClipping Or If(TextAlign = ContentAlignment.TopRight, TextFormatFlags.Right, TextFormatFlags.Left)
-            TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), flags)
-        End Sub
     End Class
 
     Public Class UltraButton
@@ -150,13 +144,6 @@ Namespace Infragistics.Win.Misc
         End Sub
 
         Public Property UseOsThemes As DefaultableBoolean
-
-        ' Paints its own face and text, which a plain button of this height leaves out.
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            e.Graphics.Clear(BackColor)
-            ControlPaint.DrawBorder3D(e.Graphics, ClientRectangle, If(Capture, Border3DStyle.Sunken, Border3DStyle.Raised))
-            TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoClipping)
-        End Sub
 
         Public Property Appearance As Appearance
             Get
