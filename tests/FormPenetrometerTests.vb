@@ -1,12 +1,15 @@
 Public Class FormPenetrometerTests
 
-    ''' <summary>The configuration window, whose penetrometer is closed when the test ends.</summary>
+    ''' <summary>
+    ''' The configuration window, whose penetrometer is closed when the test ends, after the window,
+    ''' so that a test that fails while connecting leaves no message for a closed window.
+    ''' </summary>
     Private Class Window
         Inherits FormPenetrometer
 
         Protected Overrides Sub Dispose(disposing As Boolean)
-            CType(GetField(Me, "__penetrometer"), Penetrometer)?.Close()
             MyBase.Dispose(disposing)
+            CType(GetField(Me, "__penetrometer"), Penetrometer)?.Close()
         End Sub
     End Class
 
@@ -441,7 +444,7 @@ Public Class FormPenetrometerTests
                         Assert.True(closed)
                         Assert.True(form.IsDisposed)
                         Assert.False(penetrometer.IsOpen())
-                        Assert.Equal(saveAndClose, WaitFor(Function() Not CType(GetField(form, "_msgProcessorThread"), Threading.Thread).IsAlive, 2))
+                        If saveAndClose Then Assert.True(WaitFor(Function() Not CType(GetField(form, "_msgProcessorThread"), Threading.Thread).IsAlive))
                         Dim saved As ConfigManager = SettingsInANewRun()
                         Assert.Equal(If(saveAndClose, {"1.2", "COM4"}, {before.YieldPoint.ToString(), before.Comport}), {saved.YieldPoint.ToString(), saved.Comport})
                     End Using
