@@ -72,6 +72,12 @@ Public Class FormPenetrometerTests
             Click(form, "btnOpenPenetrometer")
             Assert.Equal("Please select a comport.", boxes.Texts.Single())
 
+            CType(ControlOf(form, "cbxUseDynamicOffsetCalculation"), CheckBox).Checked = False
+            ControlOf(form, "txtOffset").Text = "x"
+            CType(ControlOf(form, "cboComPort"), ComboBox).SelectedItem = device.Port
+            Click(form, "btnOpenPenetrometer")
+            Assert.Equal("Please enter an number.", boxes.Texts.Last())
+            ControlOf(form, "txtOffset").Text = "75"
             Connect(form, device.Port, boxes)
             Assert.Equal({"Disconnect", "2001", "2.60", "0.00400000", "15/03/24", "10.0", "50", "15", "10", "20", "10.0"},
                          Values(form, "btnOpenPenetrometer", "txtSerialNumber", "txtFirmwareVersion", "txtCalibrationMultiplier", "txtCalibrationDate",
@@ -147,6 +153,16 @@ Public Class FormPenetrometerTests
             Assert.True(WaitFor(Function() device.Output().EndsWith("Received: j" & vbLf) AndAlso device.Output().Contains("Received: J,50")))
             Assert.Contains("Received: F,125" & vbLf & "Received: T,80" & vbLf & "Received: AD,20" & vbLf & "Received: AL,12" & vbLf & "Received: AU,22", device.Output())
             Assert.True(WaitFor(Function() ControlOf(form, "txtMeasurementDepth").Text = "12.5"))
+
+            ControlOf(form, "txtUpSpeed").Text = ""
+            ControlOf(form, "txtReturnDistance").Text = ""
+            Click(form, "btnApplyConfigToDevice")
+            Assert.Equal(2, boxes.Texts.Where(Function(text) text = "Applied Penetrometer Configuration.").Count())
+            Assert.True(WaitFor(Function() device.Output().Split({"Received: AU,22" & vbLf & "Received: J,50"}, StringSplitOptions.None).Length = 3))
+
+            ControlOf(form, "txtYieldPoint").Text = ""
+            Click(form, "btnApplyConfigToDevice")
+            Assert.Equal("Please enter an number.", boxes.Texts.Last())
         End Using
     End Sub
 
@@ -440,7 +456,16 @@ Public Class FormPenetrometerTests
                         AddHandler form.OnPenetrometerClosed, Sub() closed = True
                         ControlOf(form, "txtYieldPoint").Text = "1.2"
                         Dim before As ConfigManager = SettingsInANewRun()
-                        If saveAndClose Then Click(form, "btnCancel") Else form.Close()
+                        If saveAndClose Then
+                            ControlOf(form, "txtYieldPoint").Text = ""
+                            Click(form, "btnCancel")
+                            Assert.Equal({False, "Please enter an number."}, {form.IsDisposed, boxes.Texts.Last()})
+                            ControlOf(form, "txtYieldPoint").Text = "1.2"
+                            Click(form, "btnCancel")
+                        Else
+                            form.Close()
+                        End If
+                        CallPrivate(form, "OnErrorDelegate", New Evtefen.Penetrometer.ErrorEventArgs(Evtefen.Penetrometer.ErrorEventArgs.PenetrometerErrors.DeviceError, "E,late"))
                         Assert.True(closed)
                         Assert.True(form.IsDisposed)
                         Assert.False(penetrometer.IsOpen())

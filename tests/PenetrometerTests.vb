@@ -161,18 +161,24 @@ Public Class PenetrometerTests
         Using device As New DeviceRig("COM19")
             Using penetrometer As New Penetrometer
                 Dim events As Recorder = Open(penetrometer, device.Port)
-                penetrometer.MeasurementDepth = 150
-                penetrometer.TriggerThreshold = 80
-                penetrometer.DownSpeed = "20"
-                penetrometer.UpSpeed = "22"
-                penetrometer.MeasuringSpeed = "12"
-                penetrometer.ReturnDistance = "200"
-                penetrometer.ApplyChangesToDevice()
+                Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Try
+                    penetrometer.MeasurementDepth = 150
+                    penetrometer.TriggerThreshold = 80
+                    penetrometer.DownSpeed = "20"
+                    penetrometer.UpSpeed = "22,5"
+                    penetrometer.MeasuringSpeed = "12"
+                    penetrometer.ReturnDistance = "200"
+                    penetrometer.ApplyChangesToDevice()
+                Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = culture
+                End Try
                 Assert.True(WaitFor(Function() events.Connections() = 2))
             End Using
             Using penetrometer As New Penetrometer
                 Open(penetrometer, device.Port)
-                Assert.Equal({"2.60", "2001", "0.00400000", "15/03/24", 80.0, 150.0, "20", "22", "12", "200"}, Settings(penetrometer))
+                Assert.Equal({"2.60", "2001", "0.00400000", "15/03/24", 80.0, 150.0, "20", "22.5", "12", "200"}, Settings(penetrometer))
             End Using
         End Using
     End Sub

@@ -49,7 +49,7 @@ Public Class DataArgs
     ''' <remarks></remarks>
     Public Sub New(ByVal rawSamples() As Byte)
         'Resize the array so that it can store the new values
-        ReDim _rawSamples(rawSamples.Length)
+        ReDim _rawSamples(rawSamples.Length - 1)
         ' Copies the bytes, so later changes to the caller's array do not reach this object. A
         ' null argument throws when its Length is read.
         Array.Copy(rawSamples, _rawSamples, rawSamples.Length)

@@ -27,6 +27,10 @@ Public Class EnterMultiplier
             If dateMaskedTextBox.MaskCompleted Then
                 multiplier = calibrationMultiplierMaskedTextBox.Text
                 calibrationDate = dateMaskedTextBox.Text
+                'the mask shows the culture's date separator; the date is checked and sent with slashes
+                If Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "." Then
+                    calibrationDate = calibrationDate.Replace(".", "/")
+                End If
 
                 'check to make sure the first four digits are 0.00 and the length is ten characters
                 If multiplier.Substring(0, 4).Equals("0" & Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator & "00") And multiplier.Length = 10 Then
@@ -52,9 +56,6 @@ Public Class EnterMultiplier
                                 'firmware will not accept a comma. thanks Microsoft
                                 If Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "," Then
                                     multiplier = multiplier.Replace(",", ".")
-                                End If
-                                If Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "." Then
-                                    calibrationDate = calibrationDate.Replace(".", "/")
                                 End If
 
 

@@ -191,8 +191,12 @@ Partial Public Class FormPenetrometer
         Dim e As EventArgs = state
         ' Runs on a thread-pool thread, which stays blocked in Invoke until the message box is
         ' dismissed.
-        Me.Invoke(New Penetrometer.PenetrometerEventArgsDelegate(
-                  AddressOf OnError), Nothing, e)
+        Try
+            Me.Invoke(New Penetrometer.PenetrometerEventArgsDelegate(
+                      AddressOf OnError), Nothing, e)
+        Catch ex As Exception
+            ' Dont crash the application when the penetrometer error event is raised after we have closed the form
+        End Try
     End Sub
 
     Private Sub _penetrometer_OnError(ByVal sender As Object, ByVal e As ErrorEventArgs) Handles _penetrometer.OnError
@@ -500,14 +504,15 @@ Partial Public Class FormPenetrometer
 
     Public Property ComPort() As Integer
         Get
-            ' The port number is 1-based and taken from the row index. The setter treats 0 as 1.
-            Return Me.cboComPort.SelectedRow.Index + 1
+            ' The port number is taken from the selected port's name, as ports that fail to open
+            ' are left out of the list. The setter treats 0 as 1.
+            Return CInt(Val(Mid(Me.cboComPort.Text, 4)))
         End Get
         Set(ByVal value As Integer)
             If value = 0 Then
                 value = 1
             End If
-            Me.cboComPort.SelectedRow = Me.cboComPort.Rows(value - 1)
+            Me.cboComPort.Value = "COM" & value
         End Set
     End Property
 
@@ -592,6 +597,9 @@ Partial Public Class FormPenetrometer
             Me.DialogResult = DialogResult.OK
             Me.Close()
 
+        Catch ex As FormatException
+            ' A yield point that is not a number keeps the window open before the settings are saved.
+            MessageBox.Show("Please enter an number.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             Me.Cursor = Cursors.Default
         End Try

@@ -31,11 +31,10 @@ Partial Public Class FormPenetrometer
                 ' Open is called only when no instance exists, so pressing Connect again while
                 ' one exists does nothing.
                 If IsNothing(_penetrometer) Then
+                    ' Double.Parse throws on a non-numeric offset before an instance is kept.
+                    Dim calibrationOffset As Double = Double.Parse(txtOffset.Text)
                     _penetrometer = New Penetrometer
-
-                    ' Double.Parse throws on a non-numeric offset. There is no Catch here, so
-                    ' the exception leaves this method after the cursor is restored.
-                    _penetrometer.CalibrationOffset = Double.Parse(txtOffset.Text)
+                    _penetrometer.CalibrationOffset = calibrationOffset
 
                     txtConnectionStatus.Text = "Connecting"
                     btnOpenPenetrometer.Text = "Connecting"
@@ -47,6 +46,8 @@ Partial Public Class FormPenetrometer
                 MessageBox.Show("Please select a comport.")
             End If
 
+        Catch ex As FormatException
+            MessageBox.Show("Please enter an number.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -78,21 +79,28 @@ Partial Public Class FormPenetrometer
 
         If Not IsNothing(_penetrometer) Then
 
-            _penetrometer.YieldPoint = Double.Parse(txtYieldPoint.Text)
-            ' The depth is entered in mm and sent multiplied by 10, so 12.5 becomes 125.
-            _penetrometer.MeasurementDepth = Double.Parse(txtMeasurementDepth.Text) * 10.0
-            _penetrometer.TriggerThreshold = Double.Parse(txtTriggerThreshold.Text)
-            _penetrometer.UseDynamicOffsetCalibration = cbxUseDynamicOffsetCalculation.Checked
-            ' This reads txtOffset.Value, while connecting reads txtOffset.Text.
-            _penetrometer.CalibrationOffset = Double.Parse(txtOffset.Value)
-            _penetrometer.DownSpeed = Double.Parse(txtDownSpeed.Text)
-            _penetrometer.UpSpeed = Double.Parse(txtUpSpeed.Text)
-            _penetrometer.MeasuringSpeed = Double.Parse(txtMeasuringSpeed.Text)
-            ' Same scaling as depth: 3.0 mm is sent as 30.
-            _penetrometer.ReturnDistance = Double.Parse(txtReturnDistance.Text) * 10.0
-            _penetrometer.ApplyChangesToDevice()
+            Try
+                _penetrometer.YieldPoint = Double.Parse(txtYieldPoint.Text)
+                ' The depth is entered in mm and sent multiplied by 10, so 12.5 becomes 125.
+                _penetrometer.MeasurementDepth = Double.Parse(txtMeasurementDepth.Text) * 10.0
+                _penetrometer.TriggerThreshold = Double.Parse(txtTriggerThreshold.Text)
+                _penetrometer.UseDynamicOffsetCalibration = cbxUseDynamicOffsetCalculation.Checked
+                ' This reads txtOffset.Value, while connecting reads txtOffset.Text.
+                _penetrometer.CalibrationOffset = Double.Parse(txtOffset.Value)
+                _penetrometer.DownSpeed = Double.Parse(txtDownSpeed.Text)
+                ' An empty up speed or return distance, which their checks let pass, keeps the
+                ' device's value.
+                If txtUpSpeed.Text <> "" Then _penetrometer.UpSpeed = Double.Parse(txtUpSpeed.Text)
+                _penetrometer.MeasuringSpeed = Double.Parse(txtMeasuringSpeed.Text)
+                ' Same scaling as depth: 3.0 mm is sent as 30.
+                If txtReturnDistance.Text <> "" Then _penetrometer.ReturnDistance = Double.Parse(txtReturnDistance.Text) * 10.0
+                _penetrometer.ApplyChangesToDevice()
 
-            MessageBox.Show("Applied Penetrometer Configuration.")
+                MessageBox.Show("Applied Penetrometer Configuration.")
+            Catch ex As FormatException
+                ' A yield point or offset that is not a number stops the apply before anything is sent.
+                MessageBox.Show("Please enter an number.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End Try
         Else
             MessageBox.Show("Please connect to the penetrometer.", "Error", MessageBoxButtons.OK)
         End If
@@ -166,6 +174,7 @@ Partial Public Class FormPenetrometer
             frmConfirm.setPenetrometer(_penetrometer)
             frmConfirm.Center_Form()
             frmConfirm.ShowDialog()
+            frmConfirm.Dispose()
         End If
     End Sub
 
@@ -570,6 +579,7 @@ Partial Public Class FormPenetrometer
                 Else
                     MessageBox.Show("Retrieved Penetrometer Settings.")
                 End If
+                frmConfirm.Dispose()
 
         End Select
 
@@ -613,9 +623,9 @@ Partial Public Class FormPenetrometer
                         ' 500 = 0.004.
                         multiplier = controlValue / 1000.0 / calibratedWeight
 
-                        ' The multiplier is sent as text with exactly 8 decimals, so 0.004
-                        ' goes out as "0.00400000". Any finer precision is rounded away.
-                        _penetrometer.Calibrate(multiplier.ToString("F8"))
+                        ' The multiplier is sent as text with exactly 8 decimals and a dot, so
+                        ' 0.004 goes out as "0.00400000". Any finer precision is rounded away.
+                        _penetrometer.Calibrate(multiplier.ToString("F8", Globalization.CultureInfo.InvariantCulture))
                         Return True
                     Else
                         MsgBox("*Make sure to zero stand with no weight attached." & vbNewLine & _

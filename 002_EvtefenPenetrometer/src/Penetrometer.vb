@@ -167,9 +167,7 @@ Public Class Penetrometer
 
     Public ReadOnly Property PenetrometerOffset As Double
         Get
-            ' The sum is an Integer, so each addition is rounded. Six readings of 10.4 sum to 60,
-            ' giving an offset of 10 rather than 10.4.
-            Dim offset As Integer
+            Dim offset As Double
 
             For i As Integer = 0 To 5
                 offset += _offsetBuffer(i)
@@ -605,7 +603,7 @@ Public Class Penetrometer
                         ' and a line without a comma is parsed from its start.
                         idx = data.IndexOf(ProtocolCommands.CommandSeparator) + 1
                         If data.Length > MessageDataLength And idx > -1 Then
-                            parsedData = Double.Parse(data.Substring(idx, (data.Length - idx)))
+                            parsedData = Double.Parse(data.Substring(idx, (data.Length - idx)), CultureInfo.InvariantCulture)
                             AddRawData(parsedData)
 
                             ' The last OffsetBufferSize idle readings are kept in a ring, with the
@@ -633,12 +631,11 @@ Public Class Penetrometer
                             ' without notice.
                             If _testResultBufferIndex < TestResultBufferSize Then
 
-                                parsedData = Double.Parse(data.Substring(parsedDataPosition, (data.Length - parsedDataPosition)))
-                                ' A zero offset marks the first reading of a test. With dynamic
-                                ' offset the first raw reading becomes zero and later readings are
-                                ' relative to it. If the chosen offset is itself zero, this runs
-                                ' again on every reading and moves the test start time each time.
-                                If _currentOffset = 0 Then
+                                parsedData = Double.Parse(data.Substring(parsedDataPosition, (data.Length - parsedDataPosition)), CultureInfo.InvariantCulture)
+                                ' An empty result buffer marks the first reading of a test. With
+                                ' dynamic offset the first raw reading becomes zero and later
+                                ' readings are relative to it.
+                                If _testResultBufferIndex = 0 Then
                                     If UseDynamicOffsetCalibration Then
                                         _currentOffset = parsedData
                                     Else
@@ -805,26 +802,26 @@ Public Class Penetrometer
     End Function
 
     Public Sub ApplyChangesToDevice() Implements IPenetrometer.ApplyChangesToDevice
-        TransmitMessage(ProtocolCommands.MeasurementDepthWrite + ProtocolCommands.CommandSeparator + _measurementDepth.ToString)
+        TransmitMessage(ProtocolCommands.MeasurementDepthWrite + ProtocolCommands.CommandSeparator + _measurementDepth.ToString(CultureInfo.InvariantCulture))
         Thread.Sleep(100)
 
-        TransmitMessage(ProtocolCommands.TriggerThresholdWrite + ProtocolCommands.CommandSeparator + _triggerThreshold.ToString)
+        TransmitMessage(ProtocolCommands.TriggerThresholdWrite + ProtocolCommands.CommandSeparator + _triggerThreshold.ToString(CultureInfo.InvariantCulture))
         Thread.Sleep(100)
 
-        TransmitMessage(ProtocolCommands.DownSpeedWrite + ProtocolCommands.CommandSeparator + _downSpeed.ToString)
+        TransmitMessage(ProtocolCommands.DownSpeedWrite + ProtocolCommands.CommandSeparator + _downSpeed.ToString(CultureInfo.InvariantCulture))
         Thread.Sleep(100)
 
         ' Firmware up to FIRMWARE_WITH_MEASUREMENT_SPEED gets only depth, threshold and down
         ' speed. Each write is followed by a 100 ms pause before the next command.
         If Double.Parse(_versionNumber) <= FIRMWARE_WITH_MEASUREMENT_SPEED Then
         Else
-            TransmitMessage(ProtocolCommands.MeasuringSpeedWrite + ProtocolCommands.CommandSeparator + _measuringSpeed.ToString)
+            TransmitMessage(ProtocolCommands.MeasuringSpeedWrite + ProtocolCommands.CommandSeparator + _measuringSpeed.ToString(CultureInfo.InvariantCulture))
             Thread.Sleep(100)
 
-            TransmitMessage(ProtocolCommands.UpSpeedWrite + ProtocolCommands.CommandSeparator + _upSpeed.ToString)
+            TransmitMessage(ProtocolCommands.UpSpeedWrite + ProtocolCommands.CommandSeparator + _upSpeed.ToString(CultureInfo.InvariantCulture))
             Thread.Sleep(100)
 
-            TransmitMessage(ProtocolCommands.ReturnDistanceWrite + ProtocolCommands.CommandSeparator + _returnDistance.ToString)
+            TransmitMessage(ProtocolCommands.ReturnDistanceWrite + ProtocolCommands.CommandSeparator + _returnDistance.ToString(CultureInfo.InvariantCulture))
             Thread.Sleep(100)
 
         End If
@@ -837,7 +834,7 @@ Public Class Penetrometer
     ''' <summary>
     ''' The rx thread starts before the port opens. Line settings are fixed at 57600 baud, no
     ''' parity, one stop bit and no handshaking. It throws only when no port is given and none is
-    ''' configured.
+    ''' configured, after stopping the rx thread.
     ''' </summary>
     Public Sub Open(Optional comPort As String = "") Implements IPenetrometer.Open
         RaiseEvent OnConnectionStatusChanged(Me, New ConnectionStatusEventArgs(ConnectionStatusEventArgs.enuConnectionStatus.Connecting))
@@ -864,6 +861,7 @@ Public Class Penetrometer
             If ConfigManager.Instance.Comport <> String.Empty Then
                 connectionArgs.PortName = ConfigManager.Instance.Comport
             Else
+                _stopThreads = True
                 Throw (New Exception("No comport specified."))
             End If
         End If
