@@ -109,9 +109,9 @@ Partial Public Class FormPenetrometer
 
         Dim port As New System.IO.Ports.SerialPort
         port.BaudRate = 9600
-        ' Tries COM1 up to COM(OffsetBuffserSize). A port that opens and closes without error is
+        ' Tries COM1 up to COM(HighestComPort). A port that opens and closes without error is
         ' listed, and ports that throw are left out of the list.
-        For i As Short = 1 To OffsetBuffserSize
+        For i As Short = 1 To HighestComPort
             Try
                 port.PortName = "COM" & i.ToString
                 If Not port.IsOpen Then

@@ -198,7 +198,7 @@ Partial Class FormPenetrometer
         Me.InvertLoadCellCheckBox.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.InvertLoadCellCheckBox.Location = New System.Drawing.Point(732, 458)
         Me.InvertLoadCellCheckBox.Name = "InvertLoadCellCheckBox"
-        Me.InvertLoadCellCheckBox.Size = New System.Drawing.Size(116, OffsetBuffserSize)
+        Me.InvertLoadCellCheckBox.Size = New System.Drawing.Size(116, 20)
         Me.InvertLoadCellCheckBox.TabIndex = 22
         Me.InvertLoadCellCheckBox.Text = "Invert Load Cell"
         Me.InvertLoadCellCheckBox.UseVisualStyleBackColor = True
@@ -232,7 +232,7 @@ Partial Class FormPenetrometer
         Me.chkComportAutoConnect.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.chkComportAutoConnect.Location = New System.Drawing.Point(316, 21)
         Me.chkComportAutoConnect.Name = "chkComportAutoConnect"
-        Me.chkComportAutoConnect.Size = New System.Drawing.Size(103, OffsetBuffserSize)
+        Me.chkComportAutoConnect.Size = New System.Drawing.Size(103, 20)
         Me.chkComportAutoConnect.TabIndex = 18
         Me.chkComportAutoConnect.Text = "Auto Connect"
         Me.chkComportAutoConnect.UseVisualStyleBackColor = True
@@ -253,7 +253,7 @@ Partial Class FormPenetrometer
         Me.cbxUseDynamicOffsetCalculation.CheckState = System.Windows.Forms.CheckState.Checked
         Me.cbxUseDynamicOffsetCalculation.Location = New System.Drawing.Point(206, 80)
         Me.cbxUseDynamicOffsetCalculation.Name = "cbxUseDynamicOffsetCalculation"
-        Me.cbxUseDynamicOffsetCalculation.Size = New System.Drawing.Size(24, OffsetBuffserSize)
+        Me.cbxUseDynamicOffsetCalculation.Size = New System.Drawing.Size(24, 20)
         Me.cbxUseDynamicOffsetCalculation.TabIndex = 0
         '
         'lbsRadioButton
@@ -262,7 +262,7 @@ Partial Class FormPenetrometer
         Me.lbsRadioButton.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbsRadioButton.Location = New System.Drawing.Point(233, 135)
         Me.lbsRadioButton.Name = "lbsRadioButton"
-        Me.lbsRadioButton.Size = New System.Drawing.Size(42, OffsetBuffserSize)
+        Me.lbsRadioButton.Size = New System.Drawing.Size(42, 20)
         Me.lbsRadioButton.TabIndex = 13
         Me.lbsRadioButton.TabStop = True
         Me.lbsRadioButton.Text = "lbs"
@@ -286,7 +286,7 @@ Partial Class FormPenetrometer
         Me.kgRadioButton.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.kgRadioButton.Location = New System.Drawing.Point(188, 135)
         Me.kgRadioButton.Name = "kgRadioButton"
-        Me.kgRadioButton.Size = New System.Drawing.Size(39, OffsetBuffserSize)
+        Me.kgRadioButton.Size = New System.Drawing.Size(39, 20)
         Me.kgRadioButton.TabIndex = 13
         Me.kgRadioButton.TabStop = True
         Me.kgRadioButton.Text = "kg"
@@ -709,7 +709,7 @@ Partial Class FormPenetrometer
         Me.Label5.Location = New System.Drawing.Point(72, 181)
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(103, 16)
-        Me.Label5.TabIndex = OffsetBuffserSize
+        Me.Label5.TabIndex = 20
         Me.Label5.Text = "Return Distance:"
         '
         'Label4

@@ -27,7 +27,7 @@ Partial Public Class FormPenetrometer
 
     Private connectionState As Integer ' 0 - Disconnected, 1 - Connected, 3 - (Dis)Connecting...
 
-    Private Const OffsetBuffserSize As Integer = 20
+    Private Const HighestComPort As Integer = 20
     Private _offsetBufferIndex As Integer
 
     Private _penReadingAverageIndex As Integer
