@@ -225,7 +225,7 @@ Partial Public Class FormPenetrometer
                 txtDownSpeed.Enabled = True
 
 
-                If Double.Parse(_penetrometer.VersionNumber) > 2.52 Then ' Only Certain firmware revisions with support these settings.
+                If Double.Parse(_penetrometer.VersionNumber) > Penetrometer.FIRMWARE_WITH_MEASUREMENT_SPEED Then ' Only Certain firmware revisions with support these settings.
                     txtMeasuringSpeed.Enabled = True
                     txtUpSpeed.Enabled = True
                     txtReturnDistance.Enabled = True
@@ -233,7 +233,7 @@ Partial Public Class FormPenetrometer
 
                 ' Connected devices below this firmware lose the "Depth vs Pressure" output option
                 ' until the next disconnect restores it.
-                If Double.Parse(_penetrometer.VersionNumber) < 2.6 Then
+                If Double.Parse(_penetrometer.VersionNumber) < Penetrometer.FIRMWARE_WITH_DEPTH_VS_PRESSURE Then
                     'this hides the depth vs pressure option for the 2000 which it does not currently work for
                     For i As Integer = 0 To Me.comboOutputFormat.Items.Count - 1
                         If Me.comboOutputFormat.Items(i).DataValue = "Depth vs Pressure" Then

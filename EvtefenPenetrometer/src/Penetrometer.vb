@@ -169,11 +169,11 @@ Public Class Penetrometer
         Get
             Dim offset As Double
 
-            For i As Integer = 0 To 5
+            For i As Integer = 0 To OffsetBufferSize - 1
                 offset += _offsetBuffer(i)
             Next
 
-            Return offset / 6
+            Return offset / OffsetBufferSize
         End Get
     End Property
 
@@ -514,7 +514,7 @@ Public Class Penetrometer
         FireDeviceDisconnectedEvent(Nothing)
     End Sub
 
-    Private _rawDataBuffer() As Double = New Double(2000) {}
+    Private _rawDataBuffer() As Double = New Double(RawDataBuferSize) {}
     Private _rawHeadIndex As Integer = 0
     Private _rawTailIndex As Integer = 0
     Private Const RawDataBuferSize As Integer = 2000
@@ -677,7 +677,7 @@ Public Class Penetrometer
                     ' sets the multiplier to "0". Other lengths leave it unchanged, but the read
                     ' chain still continues.
                     If data.Length = 13 Then
-                        Dim val As String = data.Substring(2, 10)
+                        Dim val As String = data.Substring(DataStartInMessageFrame, 10)
                         Dim bufferVal As Double
 
                         If val.Substring(0, 4).Equals("0.00") Then
@@ -704,7 +704,7 @@ Public Class Penetrometer
                     ' parsed as dd/MM/yy with a fixed culture, and the result must lie strictly
                     ' between the two bounds.
                     If data.Length = 11 Then
-                        Dim val As String = data.Substring(2, 8)
+                        Dim val As String = data.Substring(DataStartInMessageFrame, 8)
                         Dim minDate As Date = New DateTime(1990, 5, 31, 0, 0, 0)
                         Dim maxDate As Date = New DateTime(2050, 1, 1, 0, 0, 0)
                         Dim provider As CultureInfo = New CultureInfo("en-NZ")
@@ -791,7 +791,7 @@ Public Class Penetrometer
     ''' In comma-decimal cultures dots become commas so that CDbl and Double.Parse accept the value.
     ''' </summary>
     Private Function ExtractData(ByVal data As String) As String
-        Dim index As Int16 = data.IndexOf(",") + 1
+        Dim index As Int16 = data.IndexOf(ProtocolCommands.CommandSeparator) + 1
         Dim val As String = data.Substring(index, data.Length - index - 1)
 
         If Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "," Then
