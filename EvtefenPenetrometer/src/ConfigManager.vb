@@ -36,13 +36,13 @@ Public Class ConfigManager
             Else
                 Dim row As Config.ConfigTableRow = _data.NewConfigTableRow
                 row.ComPort = String.Empty
-                row.YieldPoint = CDbl(Format(0.6, "0.0"))
+                row.YieldPoint = 0.6
                 row.UseDynamicOffsetCalibration = True
                 row.AutoReconnectToPenetrometer = False
                 row.OutputFormat = "Down"
                 ' Group size is assigned as text here; the GroupSize property reads it back
                 ' through CInt.
-                row.GroupSize = CStr(2)
+                row.GroupSize = "2"
                 row.Unit = "kg"
                 _data.Rows.Add(row)
             End If
@@ -60,11 +60,11 @@ Public Class ConfigManager
             'and add a blank row to the table
             Dim row As Config.ConfigTableRow = _data.NewConfigTableRow
             row.ComPort = String.Empty
-            row.YieldPoint = CDbl(Format(0.6, "0.0"))
+            row.YieldPoint = 0.6
             row.UseDynamicOffsetCalibration = True
             row.AutoReconnectToPenetrometer = False
             row.OutputFormat = "Down"
-            row.GroupSize = CStr(2)
+            row.GroupSize = "2"
             row.Unit = "kg"
             _data.Rows.Add(row)
         End Try

@@ -188,12 +188,11 @@ Partial Public Class FormPenetrometer
     End Sub
 
     Private Sub OnErrorDelegate(ByVal state As Object)
-        Dim e As EventArgs = state
         ' Runs on a thread-pool thread, which stays blocked in Invoke until the message box is
         ' dismissed.
         Try
             Me.Invoke(New Penetrometer.PenetrometerEventArgsDelegate(
-                      AddressOf OnError), Nothing, e)
+                      AddressOf OnError), Nothing, state)
         Catch ex As Exception
             ' Dont crash the application when the penetrometer error event is raised after we have closed the form
         End Try
@@ -333,7 +332,7 @@ Partial Public Class FormPenetrometer
     Private Function GetKeyCode1(ByVal S As String) As Keys
         Dim kc = New System.Windows.Forms.KeysConverter
         Try
-            GetKeyCode1 = CType(kc.ConvertFromString(S), Integer)
+            GetKeyCode1 = CType(kc.ConvertFromString(S), Keys)
         Catch
             GetKeyCode1 = System.Windows.Forms.Keys.None
         End Try
@@ -462,7 +461,7 @@ Partial Public Class FormPenetrometer
                             zigZagCount = 0
                             currentZigZagIntervalCount = ConfigManager.Instance.GroupSize
                         End If
-                        If Integer.Parse(ConfigManager.Instance.GroupSize) > zigZagCount + 1 Then
+                        If ConfigManager.Instance.GroupSize > zigZagCount + 1 Then
                             pressAndReleaseKey(Keys.Tab)
                             zigZagCount += 1
                         Else

@@ -24,9 +24,8 @@ Partial Public Class FormPenetrometer
 
             End If
 
-            ' The combo is cast to reach SelectedRow. Typed text that matches no row counts as
-            ' no selection.
-            If Not IsNothing(CType(cboComPort, UltraWinGrid.UltraDropDownBase).SelectedRow) Then
+            ' Typed text that matches no row counts as no selection.
+            If Not IsNothing(cboComPort.SelectedRow) Then
 
                 ' Open is called only when no instance exists, so pressing Connect again while
                 ' one exists does nothing.
@@ -39,7 +38,7 @@ Partial Public Class FormPenetrometer
                     txtConnectionStatus.Text = "Connecting"
                     btnOpenPenetrometer.Text = "Connecting"
 
-                    _penetrometer.Open(cboComPort.Text.ToString)
+                    _penetrometer.Open(cboComPort.Text)
                 End If
 
             Else
@@ -594,10 +593,8 @@ Partial Public Class FormPenetrometer
         If txtCalibrationValue.Text <> "" Then
 
             Dim controlValue As Double
-            Dim currentCalibrationValue As String
 
             If Double.TryParse(txtCalibrationValue.Text, controlValue) = True Then
-                currentCalibrationValue = txtCalibrationValue.Text
 
                 ' Without the password, the weight must be strictly above 1500 g, so 1500
                 ' itself is rejected. The drop from zero must also fall between a sixth and a

@@ -443,7 +443,7 @@ Public Class Penetrometer
             ' A later reading above the candidate means the curve recovered, so the candidate is
             ' dropped by setting it back to zero.
             If _testResultBuffer(yieldIndex) < _testResultBuffer(i) Then
-                yieldIndex = Nothing
+                yieldIndex = 0
             Else
                 ' A yield needs the curve still falling and the latest reading more than
                 ' YieldPoint below the candidate. For readings 10, 30, 25, 20, 15 with YieldPoint
@@ -939,19 +939,11 @@ Public Class Penetrometer
 
 
     Public Sub TransmitDate(calibrationDate As String) Implements IPenetrometer.TransmitDate
-        Dim cmd As String = ""
-
-        cmd += "D" + ProtocolCommands.CommandSeparator + calibrationDate
-        TransmitMessage(cmd)
+        TransmitMessage("D" + ProtocolCommands.CommandSeparator + calibrationDate)
     End Sub
 
     Public Sub TransmitMultiplier(calibrationMultiplier As String) Implements IPenetrometer.TransmitMultiplier
-
-        Dim cmd As String = ""
-
-        cmd += ProtocolCommands.CalibrationMultiplierWrite + ProtocolCommands.CommandSeparator + calibrationMultiplier
-        TransmitMessage(cmd)
-
+        TransmitMessage(ProtocolCommands.CalibrationMultiplierWrite + ProtocolCommands.CommandSeparator + calibrationMultiplier)
     End Sub
 
 
