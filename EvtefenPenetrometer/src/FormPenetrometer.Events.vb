@@ -329,12 +329,12 @@ Partial Public Class FormPenetrometer
         PressKey(keys, True)
     End Sub
 
-    Private Function GetKeyCode1(ByVal S As String) As Keys
+    Private Function GetKeyCode(ByVal S As String) As Keys
         Dim kc = New System.Windows.Forms.KeysConverter
         Try
-            GetKeyCode1 = CType(kc.ConvertFromString(S), Keys)
+            GetKeyCode = CType(kc.ConvertFromString(S), Keys)
         Catch
-            GetKeyCode1 = System.Windows.Forms.Keys.None
+            GetKeyCode = System.Windows.Forms.Keys.None
         End Try
     End Function
 
@@ -352,7 +352,7 @@ Partial Public Class FormPenetrometer
                 Case ","c
                     pressAndReleaseKey(Keys.Oemcomma)
                 Case Else
-                    pressAndReleaseKey(GetKeyCode1(c))
+                    pressAndReleaseKey(GetKeyCode(c))
             End Select
         Next
     End Sub
@@ -475,10 +475,10 @@ Partial Public Class FormPenetrometer
                         For i As Integer = 0 To destData.Length - 1
                             Dim depth As Double = distancePerCount * i
                             Dim depthStr As String = depth.ToString("F3")
-                            Dim newValueStr1 As String = destData(i).ToString("F3")
+                            Dim pressureStr As String = destData(i).ToString("F3")
                             typeString(depthStr)
                             pressAndReleaseKey(Keys.Tab)
-                            typeString(newValueStr1)
+                            typeString(pressureStr)
                             pressAndReleaseKey(Keys.Return)
                         Next
                 End Select

@@ -660,7 +660,7 @@ Partial Public Class FormPenetrometer
         ' The same button serves two stages. The first press shows the weight entry, and the
         ' second tries to save. The caption resets only when calibration succeeds, so a failed
         ' attempt can be retried.
-        If btnRecalibrate.Text = "Recalibrate" Then ' If first press retime
+        If btnRecalibrate.Text = "Recalibrate" Then ' If first press of button
 
             txtCalibrationValue.Visible = True
             lblCalibrationKgs.Visible = True
@@ -682,7 +682,7 @@ Partial Public Class FormPenetrometer
 
 #End Region
 
-#Region "'Output Format/ZigZag"
+#Region "Output Format/ZigZag"
     ''' <summary>
     ''' Empty text is skipped, so clearing the combo never saves a blank format. Every other
     ''' change is saved at once.
@@ -712,7 +712,7 @@ Partial Public Class FormPenetrometer
     End Sub
 
     Private Sub btnLinkEnable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLinkEnable.Click
-        ' Fix discconect error
+        ' The output link works only while connected.
         If btnOpenPenetrometer.Text = "Disconnect" Then
             If btnLinkEnable.Text = "Enable" Then
                 btnLinkEnable.Text = "Disable"

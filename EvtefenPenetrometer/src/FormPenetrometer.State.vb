@@ -11,7 +11,7 @@ Partial Public Class FormPenetrometer
     ''' </summary>
     Private _commandMsgQueue As New Queue
 
-    'used to handle logging
+    'the output formats as the window lists them at load, restored on disconnect
     Private backup_output_format As New ArrayList
 
     Private _penetrometerOffset As Double = 0.0

@@ -25,7 +25,7 @@ Partial Public Class FormPenetrometer
     Private password As Int64
 
 
-    Private connectionState As Integer ' 0 - Disconnected, 1 - Connected, 3 - (Dis)Connecting...
+    Private connectionState As Integer ' 0 - no status yet, 1 - Connecting, 2 - Connected, 3 - Disconnected
 
     Private Const HighestComPort As Integer = 20
     Private _offsetBufferIndex As Integer

@@ -332,14 +332,14 @@ Public Class Penetrometer
             ' created.
             If IsNothing(_serialPort) Then
                 _connectionTimeoutValue = ProtocolConstants.ConnectionTimeout
-                Dim _connection As SerialPortParameters = connection
+                Dim parameters As SerialPortParameters = connection
 
                 _serialPort = New SerialPort
-                _serialPort.PortName = _connection.PortName
-                _serialPort.BaudRate = _connection.BaudRate
-                _serialPort.Parity = _connection.Parity
-                _serialPort.StopBits = _connection.StopBits
-                _serialPort.Handshake = _connection.HandShaking
+                _serialPort.PortName = parameters.PortName
+                _serialPort.BaudRate = parameters.BaudRate
+                _serialPort.Parity = parameters.Parity
+                _serialPort.StopBits = parameters.StopBits
+                _serialPort.Handshake = parameters.HandShaking
             End If
 
 
@@ -773,7 +773,7 @@ Public Class Penetrometer
         End If
     End Sub
 
-    Private Sub _serialPort_DataAvailable(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs) Handles _serialPort.DataReceived
+    Private Sub _serialPort_DataReceived(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs) Handles _serialPort.DataReceived
         Try
             Dim message As String = _serialPort.ReadLine
             ProcessRxQueue(message)
