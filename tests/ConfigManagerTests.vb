@@ -5,7 +5,7 @@ Public Class ConfigManagerTests
     End Function
 
     <Fact>
-    Public Sub DefaultsOnFirstUseAndSavedValuesReadBackInASettingsInANewRun()
+    Public Sub DefaultsOnFirstUseAndSavedValuesReadBackInANewRun()
         File.Delete(CStr(GetField(SettingsInANewRun(), "ConfigPath")))
         Dim config As ConfigManager = SettingsInANewRun()
         Assert.Equal({"", 0.6, True, False, "Down", 2, "kg"}, Values(config))
