@@ -1,6 +1,5 @@
 Imports System.Threading
 Imports Infragistics.Win.UltraWinChart
-Imports Infragistics.Win
 Imports System.ComponentModel
 
 Partial Public Class FormPenetrometer
