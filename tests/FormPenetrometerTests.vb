@@ -13,11 +13,16 @@ Public Class FormPenetrometerTests
         End Sub
     End Class
 
-    Private Shared Sub Connect(form As FormPenetrometer, port As String, boxes As MessageBoxes)
+    ''' <summary>Shows the window, picks the port and presses Connect.</summary>
+    Private Shared Sub StartConnecting(form As FormPenetrometer, port As String)
         form.Show()
         SerialEventRaiser.Start(form)
         CType(ControlOf(form, "cboComPort"), ComboBox).SelectedItem = port
         Click(form, "btnOpenPenetrometer")
+    End Sub
+
+    Private Shared Sub Connect(form As FormPenetrometer, port As String, boxes As MessageBoxes)
+        StartConnecting(form, port)
         Assert.True(WaitFor(Function() boxes.Texts.Contains("Retrieved Penetrometer Settings.")))
         Assert.Equal("Connected", ControlOf(form, "txtConnectionStatus").Text)
     End Sub
@@ -114,10 +119,7 @@ Public Class FormPenetrometerTests
                                  message = ControlOf(dialog, "messageLabel").Text
                                  dialog.Close()
                              End Sub
-            form.Show()
-            SerialEventRaiser.Start(form)
-            CType(ControlOf(form, "cboComPort"), ComboBox).SelectedItem = device.Port
-            Click(form, "btnOpenPenetrometer")
+            StartConnecting(form, device.Port)
             Assert.True(WaitFor(Function() message IsNot Nothing))
             Assert.Equal("Multiplier and date is invalid.", message)
             Assert.Empty(boxes.Texts)
@@ -128,10 +130,7 @@ Public Class FormPenetrometerTests
     Public Sub APortWithNoDeviceAnsweringCannotBeLocated()
         Using device As New DeviceRig("COM4"), boxes As New MessageBoxes, form As New Window
             device.StopDevice()
-            form.Show()
-            SerialEventRaiser.Start(form)
-            CType(ControlOf(form, "cboComPort"), ComboBox).SelectedItem = device.Port
-            Click(form, "btnOpenPenetrometer")
+            StartConnecting(form, device.Port)
             Assert.True(WaitFor(Function() boxes.Texts.Count = 1, 8))
             Assert.Equal("Cannot locate penetrometer.", boxes.Texts.Single())
             Assert.Null(GetField(form, "__penetrometer"))
